@@ -123,7 +123,7 @@ Public Class Form_ServicoAppOnline
         Me.WindowState = FormWindowState.Minimized
     End Sub
     Private Sub GetPedidoApp()
-        Dim PedidosAPI = ObdeVia.GetPedidoAPI()
+        Dim PedidosAPI = ObdeVia.GetPedidoDorleRel()
         If Not IsNothing(PedidosAPI) Then
             If PedidosAPI.Count > 0 Then
                 NIcon.ShowBalloonTip(1500, "Pedidos Online", "Importando (" & PedidosAPI.Count & ") Pedidos ...", ToolTipIcon.Info)
@@ -262,7 +262,7 @@ Public Class Form_ServicoAppOnline
 
     Private Sub ObjectListTaxas_ButtonClick(sender As Object, e As CellClickEventArgs) Handles ObjectListPedido.ButtonClick
         ' Reads the ID from column 1 and fetches that order again before printing it.
-        Dim PedidoAPI = ObdeVia.GetPedidoAPI(CLng(e.Item.SubItems(1).Text))
+        Dim PedidoAPI = ObdeVia.GetPedidoJson_Local(CLng(e.Item.SubItems(1).Text))
         If Not IsNothing(PedidoAPI) Then
             NIcon.ShowBalloonTip(1500, "Pedidos Online", "Reimpressão Pedido ", ToolTipIcon.Info)
             GetPedido(PedidoAPI)
