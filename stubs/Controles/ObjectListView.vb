@@ -3,7 +3,6 @@
 ' header styles, row colours, row borders and button cells, and shows EmptyListMsg when empty.
 Imports System.Collections
 Imports System.ComponentModel
-Imports System.Windows.Forms.VisualStyles
 
 Namespace BrightIdeasSoftware
 
@@ -206,10 +205,9 @@ Namespace BrightIdeasSoftware
                 e.Graphics.FillRectangle(fundo, e.Bounds)
             End Using
             If coluna.IsButton Then
-                ButtonRenderer.DrawButton(e.Graphics, Rectangle.Inflate(e.Bounds, -2, -2), e.SubItem.Text, Font, False, PushButtonState.Normal)
-            Else
-                TextRenderer.DrawText(e.Graphics, e.SubItem.Text, Font, e.Bounds, e.Item.ForeColor, Alinhamento(coluna.TextAlign))
+                ControlPaint.DrawButton(e.Graphics, e.Bounds, ButtonState.Normal)
             End If
+            TextRenderer.DrawText(e.Graphics, e.SubItem.Text, Font, e.Bounds, e.Item.ForeColor, Alinhamento(coluna.TextAlign))
             ' The row's decorations are drawn over its last cell, once the whole row is painted.
             If e.ColumnIndex = Columns.Count - 1 Then
                 Dim linha = TryCast(e.Item, OLVListItem)
