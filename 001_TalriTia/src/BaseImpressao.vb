@@ -23,11 +23,13 @@ Public Class BaseImpressao
         ' Bobina must exceed x.
         Dim fator = StrSize.Width / RectSize.Width
         If fator < 1 Then fator = 1
-        ' The area is one font height taller than the estimated lines.
+        ' The area is one font height taller than the estimated lines. It wraps the text without
+        ' clipping it: libgdiplus clips print text by a misplaced box.
         Dim Area = New RectangleF(x, linha, RectSize.Width, fonte.Height + fonte.Height * fator)
         Dim formato As New StringFormat With {
                 .Alignment = alinhamento,
-                .LineAlignment = alinhamento
+                .LineAlignment = alinhamento,
+                .FormatFlags = StringFormatFlags.NoClip
             }
         e.Graphics.DrawString(Texto, fonte, Brushes.Black, Area, formato)
 

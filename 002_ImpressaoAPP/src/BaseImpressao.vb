@@ -70,6 +70,8 @@ Public Class BaseImpressao
         ' Vertical alignment reuses the horizontal value, so Center also centres the text in the
         ' box's spare height.
         stfImp.LineAlignment = alinhamento
+        ' The box wraps the text without clipping it: libgdiplus clips print text by a misplaced box.
+        stfImp.FormatFlags = StringFormatFlags.NoClip
 
         ' Desenha o texto dentro do retângulo.
         e.Graphics.DrawString(Texto, fonte, Brushes.Black, Rect, stfImp)
@@ -108,6 +110,7 @@ Public Class BaseImpressao
         Dim stfImp As StringFormat = New StringFormat()
         stfImp.Alignment = alinhamento
         stfImp.LineAlignment = alinhamento
+        stfImp.FormatFlags = StringFormatFlags.NoClip
         e.Graphics.DrawString(Texto, fonte, Brushes.Black, Rect, stfImp)
         ' Advances by the measured height only, with no 5-unit gap, unlike the blank case.
         linha += Rect.Height
