@@ -87,7 +87,9 @@ Public Class Form_ServicoAppOnline
                 ' to 0 only on load, so a start through btnIniciar after five failures returns
                 ' here at once.
                 If BackgroundWorker.CancellationPending Or ErroServico >= 5 Then Return
-                integracao.services()
+                ' The poll runs on the window's thread, so the order dialog it opens gets its Await
+                ' continuations on its own thread.
+                Invoke(New MethodInvoker(AddressOf integracao.services))
                 ' Five seconds between polls. Cancellation is only checked at the top of the loop,
                 ' so a stop can wait for the current poll plus this pause.
                 Thread.Sleep(5000)
