@@ -24,7 +24,7 @@ Public Class DorleRel
     End Sub
     Private Function ConexaoAPP() As String
         Try
-            Dim myHttpWebRequest As System.Net.HttpWebRequest = DirectCast(WebRequest.Create("https://pos.globalfoodsoft.com/pos/order/pop"), HttpWebRequest)
+            Dim myHttpWebRequest As System.Net.HttpWebRequest = DirectCast(WebRequest.Create(If(String.IsNullOrWhiteSpace(AppOnline.URL_API), "https://pos.globalfoodsoft.com/pos/order/pop", AppOnline.URL_API)), HttpWebRequest)
             myHttpWebRequest.Method = WebRequestMethods.Http.Post
             ' The POST sends no body, so the length is set to zero explicitly.
             myHttpWebRequest.ContentLength = 0
@@ -35,6 +35,7 @@ Public Class DorleRel
             If Not IsNothing(myWebResponse) Then
                 Dim reader As New StreamReader(myWebResponse.GetResponseStream())
                 Dim pedido As String = Trim(reader.ReadToEnd())
+                myWebResponse.Close()
                 ' A trimmed response of 90 characters or fewer is treated as "no order", the same
                 ' as an empty reply.
                 If pedido.Length > 90 Then
@@ -116,7 +117,7 @@ Public Class DorleRel
     Public Function GetPedidoJson_Local(ID As Long) As order
         ' The folder name comes from the current month and year, with no leading zero (month 3
         ' gives "3_"). An order saved in an earlier month is therefore not found.
-        Dim Path As String = "C:\DorleRel\Pedidos\" & Now.Month & "_" & Now.Year & "\" & ID.ToString & ".xml"
+        Dim Path As String = "C:\DorleRel\Pedidos\" & Now.Month & "_" & Now.Year & "/" & ID.ToString & ".xml"
         If File.Exists(Path) Then
             Dim Pedido_String = New StreamReader(Path).ReadToEnd()
             If String.IsNullOrWhiteSpace(Pedido_String) = False Then

@@ -13,7 +13,7 @@ Public Class Json
 
 
         ' The month is not zero-padded, so month 3 gives a folder starting "3_".
-        Dim Dir As String = $"C:\DorleRel\Pedidos\{Now.Month}_{Now.Year}\{ID}.json"
+        Dim Dir As String = $"C:\DorleRel\Pedidos\{Now.Month}_{Now.Year}/{ID}.json"
 
         If File.Exists(Dir) Then
 
