@@ -31,9 +31,10 @@ Public Class Form_ServicoAppOnline
         ' The literal "token" is treated the same as an empty setting.
         If String.IsNullOrWhiteSpace(AppOnline.Token) OrElse AppOnline.Token.Equals("token") Then
             MsgBox("Token não configurado!")
-            ' The dialog is modal, so it closes before the client below is built from
-            ' AppOnline.Token.
+            ' The dialog is modal, so it closes before the client below is built; the settings
+            ' it saved are read again for it.
             Form_config.ShowDialog()
+            AppOnline = AppOnlineBll.GetConfigApp
 
         End If
         ObdeVia = New DorleRel(AppOnline.Token)

@@ -288,7 +288,6 @@ Public Class Form_ServicoAppOnline
 
     Public Sub AtualizarObjectListView()
         Try
-            If GlobalConfig.ListaPedido.Count > 0 Then
                 '# Ordena Objects por ID Pedido
                 ObjectListPedido.SetObjects(GlobalConfig.ListaPedido.OrderByDescending(Function(c) c.ID))
 
@@ -308,7 +307,6 @@ Public Class Form_ServicoAppOnline
                 ' also equals dinheiro plus cartao.
                 lbltotal.Text = FormatCurrency(totalTaxaEntrega + totalTaxaRetirada)
 
-            End If
         Catch ex As Exception
             MsgBox(MethodBase.GetCurrentMethod().Name & " " & ex.GetBaseException.ToString, MsgBoxStyle.Critical, "Falha :/")
         End Try
