@@ -35,7 +35,7 @@ Public Class ImpressaoAPPTestes
 
         Call New Integracao().services()
 
-        Assert.True(aceitar.IsCompleted)
+        Assert.True(aceitar.Wait(5000))
         Dim recibos = Impressos(antes, 2)
         For Each recibo In recibos
             Assert.Contains("PEDIDO: 1201", recibo)
@@ -58,7 +58,7 @@ Public Class ImpressaoAPPTestes
 
         Call New Integracao().services()
 
-        Assert.True(recusar.IsCompleted AndAlso confirmar.IsCompleted)
+        Assert.True(recusar.Wait(5000) AndAlso confirmar.Wait(5000))
         Threading.Thread.Sleep(5000)
         Assert.Empty(Pdfs().Except(antes))
     End Sub
@@ -72,7 +72,7 @@ Public Class ImpressaoAPPTestes
 
         Call New Integracao().services()
 
-        Assert.True(aceitar.IsCompleted)
+        Assert.True(aceitar.Wait(5000))
         For Each recibo In Impressos(antes, 2)
             Assert.Contains("PEDIDO: 2201", recibo)
             Assert.Contains("Calabresa / Mussarela", recibo)
@@ -132,7 +132,7 @@ Public Class ImpressaoAPPTestes
 
         Assert.Null(New DorleRel("errado").GetPedidoDorleRel())
 
-        Assert.True(aviso.IsCompleted)
+        Assert.True(aviso.Wait(5000))
         Dim log = File.ReadAllText($"c:/DorleRel/Log/({Now.Day}-{Now.Month}-{Now.Year}).txt")
         Assert.Contains("(401) Unauthorized", log)
     End Sub

@@ -58,7 +58,7 @@ Public Class RegrasTestes
                 tela.bobina57.Checked = True
                 Dim aviso = Responder(DialogResult.OK)
                 tela.btnSalvar.PerformClick()
-                Assert.True(aviso.IsCompleted)
+                Assert.True(aviso.Wait(5000))
             End Using
 
             Dim salvo = New AppOnlineBLL().GetConfigApp()

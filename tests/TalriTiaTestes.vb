@@ -26,7 +26,7 @@ Public Class TalriTiaTestes
 
         Dim janela As New Form_ServicoAppOnline
         NaJanela(janela, Sub()
-            Assert.True(salvo.IsCompleted)
+            Assert.True(salvo.Wait(5000))
             Bombear(Function() janela.ObjectListPedido.Items.Cast(Of ListViewItem).Any(Function(l) l.SubItems(1).Text = "6101"))
 
             Dim recibo = Impressos(antes, 1).Single()
