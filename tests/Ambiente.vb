@@ -42,7 +42,8 @@ Public Module Ambiente
         livre.Stop()
         Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Servidor.exe")
         Dim servidorPedidos = Process.Start(New ProcessStartInfo("mono", $"""{exe}"" {Porta} ""{Servidor}"" {Token}") With {.UseShellExecute = False})
-        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() servidorPedidos.Kill()
+        ' xunit runs the tests in an AppDomain of their own, which is unloaded when the run ends.
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() Process.GetProcessById(servidorPedidos.Id).Kill()
         ' The Soltanex addresses reach the server through the proxy, as in the start command.
         Environment.SetEnvironmentVariable("http_proxy", $"http://127.0.0.1:{Porta}")
         Bombear(Function()
