@@ -1,7 +1,6 @@
 ' Stand-in for the ObjectListView library (BrightIdeasSoftware), which NuGet does not serve: a
 ' details ListView that shows the objects given to SetObjects by each column's AspectName, draws
 ' header styles, row colours, row borders and button cells, and shows EmptyListMsg when empty.
-Imports System.Collections
 Imports System.ComponentModel
 
 Namespace BrightIdeasSoftware

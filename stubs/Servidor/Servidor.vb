@@ -12,7 +12,6 @@ Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Text
-Imports System.Xml.Linq
 Imports Newtonsoft.Json.Linq
 
 Module Servidor
