@@ -120,9 +120,9 @@ Public Class ImpressaoAPPTestes
 
             ' Without a restaurant the saved platform order is printed again.
             AppOnline.IdRestaurante = 0
-                antes = Pdfs()
-                Clicar(lista, linha("1401"), 2)
-                Assert.All(Impressos(antes, 2), Sub(recibo) Assert.Contains("PEDIDO: 1401", recibo))
+            antes = Pdfs()
+            Clicar(lista, linha("1401"), 2)
+            Assert.All(Impressos(antes, 2), Sub(recibo) Assert.Contains("PEDIDO: 1401", recibo))
         End Sub)
     End Sub
 
