@@ -59,11 +59,12 @@ Public Module Ambiente
 
     ''' <summary>
     ''' An example order with another id, as the file that the platform, the Soltanex API or the
-    ''' program's own month folder holds.
+    ''' program's own month folder holds; semCampo leaves that XML element out.
     ''' </summary>
-    Public Sub Exemplo(nome As String, id As Integer, destino As String)
+    Public Sub Exemplo(nome As String, id As Integer, destino As String, Optional semCampo As String = Nothing)
         Dim origem = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "exemplos", nome)
         Dim texto = File.ReadAllText(origem).Replace(Path.GetFileNameWithoutExtension(nome), id.ToString())
+        If semCampo IsNot Nothing Then texto = Text.RegularExpressions.Regex.Replace(texto, $"<{semCampo}>.*</{semCampo}>", "")
         Directory.CreateDirectory(destino)
         File.WriteAllText(Path.Combine(destino, id & Path.GetExtension(nome)), texto)
     End Sub
@@ -115,6 +116,32 @@ Public Module Ambiente
 
     Public Function Responder(resposta As DialogResult) As Task
         Return Quando("MessageBoxForm", Sub(f) f.DialogResult = resposta)
+    End Function
+
+    ''' <summary>
+    ''' Answers OK to every message box that shows in the given seconds; the task gives how many
+    ''' there were.
+    ''' </summary>
+    Public Function Caixas(segundos As Integer) As Task(Of Integer)
+        Return Task.Run(Function()
+                            Dim vistas As New HashSet(Of Form)
+                            Dim limite = Now.AddSeconds(segundos)
+                            Do While Now < limite
+                                Dim abertas As Form() = {}
+                                Try
+                                    abertas = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible).ToArray()
+                                Catch
+                                End Try
+                                For Each caixa In abertas
+                                    If vistas.Add(caixa) Then
+                                        Thread.Sleep(300)
+                                        caixa.BeginInvoke(New MethodInvoker(Sub() caixa.DialogResult = DialogResult.OK))
+                                    End If
+                                Next
+                                Thread.Sleep(100)
+                            Loop
+                            Return vistas.Count
+                        End Function)
     End Function
 
     Public Function Pdfs() As String()

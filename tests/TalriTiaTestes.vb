@@ -34,6 +34,13 @@ Public Class TalriTiaTestes
             Assert.Contains("Pizza Margherita", recibo)
             Assert.DoesNotContain("Taxa de entrega", recibo)
             Assert.True(File.Exists(Path.Combine(PastaDoMes(), "6101.xml")))
+
+            ' With no phone the client is left out: one message, and the receipt still prints.
+            antes = Pdfs()
+            Dim mensagens = Caixas(20)
+            Exemplo("1001.xml", 6102, Path.Combine(Servidor, "plataforma"), "client_phone")
+            Assert.Contains("PEDIDO: 6102", Impressos(antes, 1).Single())
+            Assert.Equal(1, mensagens.Result)
         End Sub)
     End Sub
 

@@ -19,19 +19,20 @@ Public Class BaseImpressao
         End If
         Dim StrSize = TextRenderer.MeasureText(Texto, fonte)
         Dim RectSize As New SizeF(Bobina - x, fonte.Height)
-        ' Estimated number of wrapped lines. Text 600 wide with Bobina 300 and x 0 gives fator 2.
-        ' Bobina must exceed x.
-        Dim fator = StrSize.Width / RectSize.Width
+        ' Estimated number of wrapped lines, rounded up to whole lines. Text 600 wide with Bobina
+        ' 300 and x 0 gives fator 2, and text 450 wide gives 2 as well. Bobina must exceed x.
+        Dim fator = Math.Ceiling(StrSize.Width / RectSize.Width)
         If fator < 1 Then fator = 1
-        ' The area is one font height taller than the estimated lines. It wraps the text without
-        ' clipping it: libgdiplus clips print text by a misplaced box.
+        ' The area is one font height taller than the estimated lines, and the text keeps to its
+        ' top. It wraps the text without clipping it: libgdiplus clips print text by a misplaced box.
         Dim Area = New RectangleF(x, linha, RectSize.Width, fonte.Height + fonte.Height * fator)
         Dim formato As New StringFormat With {
                 .Alignment = alinhamento,
-                .LineAlignment = alinhamento,
+                .LineAlignment = StringAlignment.Near,
                 .FormatFlags = StringFormatFlags.NoClip
             }
         e.Graphics.DrawString(Texto, fonte, Brushes.Black, Area, formato)
+        formato.Dispose()
 
         ' linha is ByRef, so the caller's current line moves below this block.
         linha += fonte.Height * fator + 5

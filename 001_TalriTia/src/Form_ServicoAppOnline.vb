@@ -74,6 +74,7 @@ Public Class Form_ServicoAppOnline
         ' finish first.
         BackgroundWorker.CancelAsync()
         NIcon.ShowBalloonTip(1500, "Pedidos Online", "Serviço Pedido Online foi destivado!", ToolTipIcon.Warning)
+        Call EscondeIcone()
         Me.Close()
     End Sub
 
@@ -98,13 +99,14 @@ Public Class Form_ServicoAppOnline
     Private Sub BackgroundWorker_DoWork(sender As Object, e As DoWorkEventArgs) Handles BackgroundWorker.DoWork
         While True
             Try
-                ' The loop ends on cancellation or once five polling cycles have failed; the
-                ' counter adds up over the whole run, and only Load sets it back to zero.
+                ' The loop ends on cancellation or once five polling cycles in a row have failed;
+                ' each cycle that completes sets the counter back to zero.
                 If BackgroundWorker.CancellationPending Or ErroServico >= 5 Then
                     Exit While
                 End If
 
                 Call GetPedidoApp()
+                ErroServico = 0
 
                 ' Waits 5000 ms between polls. When a cycle throws, this sleep is skipped, so the
                 ' next poll starts right after the message box is closed.
@@ -284,8 +286,8 @@ Public Class Form_ServicoAppOnline
     End Sub
 
     Private Sub btnLimpar_Click(sender As Object, e As EventArgs) Handles btnLimpar.Click
-        ' Only the displayed rows are cleared. ListaPedido keeps its IDs, so the next update shows
-        ' them again.
+        ' The IDs go with the rows, so the next update shows only the orders that come after.
+        ListaPedido.Clear()
         ObjectListPedido.Items.Clear()
     End Sub
 

@@ -121,7 +121,7 @@ Public Class Imprimir
             Linha += FonteNegrito.Height + 5
 
             e.Graphics.DrawString("NOME: ", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
-            e.Graphics.DrawString(Cliente.client_first_name + If(IsNothing(Cliente.client_last_name), "", " " + Cliente.client_last_name), FonteNormal, Brushes.Black, (FonteNormal.Size * 5) + 5, Linha, New StringFormat)
+            e.Graphics.DrawString(Cliente?.client_first_name + If(IsNothing(Cliente?.client_last_name), "", " " + Cliente.client_last_name), FonteNormal, Brushes.Black, (FonteNormal.Size * 5) + 5, Linha, New StringFormat)
 
             Linha += FonteNegrito.Height + 5
 
@@ -130,12 +130,12 @@ Public Class Imprimir
             AddRectLinhaInteira(e, EnderecoFinal, FonteNormal, FonteNormal.Size * 4 + 6, Linha, StringAlignment.Near, False)
 
             e.Graphics.DrawString("TELEFONE: ", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
-            e.Graphics.DrawString(Cliente.client_phone, FonteNormal, Brushes.Black, (FonteNormal.Size * 9) + 1, Linha, New StringFormat)
+            e.Graphics.DrawString(Cliente?.client_phone, FonteNormal, Brushes.Black, (FonteNormal.Size * 9) + 1, Linha, New StringFormat)
 
             Linha += FonteTitulo.Height + 5
 
             e.Graphics.DrawString("EMAIL: ", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
-            e.Graphics.DrawString(Cliente.client_email, FonteNormal, Brushes.Black, (FonteNormal.Size * 9) + 1, Linha, New StringFormat)
+            e.Graphics.DrawString(Cliente?.client_email, FonteNormal, Brushes.Black, (FonteNormal.Size * 9) + 1, Linha, New StringFormat)
 
             Linha += 20
         Catch ex As Exception
@@ -270,7 +270,7 @@ Public Class Imprimir
     End Sub
     Private Sub ImprimirPagamento(e As PrintPageEventArgs)
 
-        Dim Informacao As String = Pagamento.payment & " " & Pagamento.instructions
+        Dim Informacao As String = Pagamento?.payment & " " & Pagamento?.instructions
         Dim SizeTamanhoBobinaMenorMargens As New SizeF(Bobina - 40, FonteNormal.Height)
         ' Price column x scales with font size, for example size 8 gives 8 * 16 + 4 = 132.
         Dim LarguraDoPreco As Int16 = (FonteNormal.Size * 16) + 4, Cx As Integer, Cy As Integer
@@ -326,36 +326,39 @@ Public Class Imprimir
                     End If
                 End If
             Else
+                ' With no payment data the order's own total is printed.
                 Linha += 5
                 e.Graphics.DrawString("TOTAL PEDIDO:", FonteTitulo, Brushes.Black, 5, Linha, New StringFormat)
-                e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteTitulo, Brushes.Black, LarguraDoPreco, Linha, New StringFormat)
+                e.Graphics.DrawString(FormatCurrency(Pedido.total_price), FonteTitulo, Brushes.Black, LarguraDoPreco, Linha, New StringFormat)
                 Linha += FonteTitulo.Height + 2
                 e.Graphics.DrawLine(CanetaDaImpressora, 5, Linha, Bobina, Linha)
             End If
             Linha += 10
             ' Any code other than CARD or CARD_PHONE is printed under the cash label.
-            Select Case Pagamento.payment
-                Case "CASH"
-                    e.Graphics.DrawString("DINHEIRO:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
-                    e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, LarguraDoPreco, Linha, New StringFormat)
-                    Linha += 20
-                Case "CARD"
-                    e.Graphics.DrawString("CARTAO:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
-                    e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, LarguraDoPreco, Linha, New StringFormat)
-                    Linha += 20
-                Case "CARD_PHONE"
-                    e.Graphics.DrawString("TICKET:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
-                    e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, LarguraDoPreco, Linha, New StringFormat)
-                    Linha += 20
-                Case Else
-                    e.Graphics.DrawString("DINHEIRO:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
-                    e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, LarguraDoPreco, Linha, New StringFormat)
-                    Linha += 20
-            End Select
+            If Not IsNothing(Pagamento) Then
+                Select Case Pagamento.payment
+                    Case "CASH"
+                        e.Graphics.DrawString("DINHEIRO:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
+                        e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, LarguraDoPreco, Linha, New StringFormat)
+                        Linha += 20
+                    Case "CARD"
+                        e.Graphics.DrawString("CARTAO:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
+                        e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, LarguraDoPreco, Linha, New StringFormat)
+                        Linha += 20
+                    Case "CARD_PHONE"
+                        e.Graphics.DrawString("TICKET:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
+                        e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, LarguraDoPreco, Linha, New StringFormat)
+                        Linha += 20
+                    Case Else
+                        e.Graphics.DrawString("DINHEIRO:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
+                        e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, LarguraDoPreco, Linha, New StringFormat)
+                        Linha += 20
+                End Select
+            End If
             If Not String.IsNullOrWhiteSpace(Informacao) Then
-                ' Removes the payment codes wherever they occur in the text, including inside
-                ' instructions.
-                Informacao = Informacao.Replace("CASH", "").Replace("CARD", "")
+                ' A payment code is already printed under its label above, so only the instructions
+                ' follow it; any other payment text is printed as it is.
+                If {"CASH", "CARD", "CARD_PHONE"}.Contains(Pagamento.payment) Then Informacao = Pagamento.instructions
                 AddRectLinhaInteira(e, Informacao, FonteNormal, 5, Linha, StringAlignment.Near, False)
             End If
             Linha += 20
@@ -368,7 +371,7 @@ Public Class Imprimir
     End Sub
     ''' <summary>
     ''' Pens, position and fonts are recreated at the top of every page, so each copy starts at the
-    ''' top with fresh state.
+    ''' top with fresh state, and the pens and fonts are released at its end.
     ''' </summary>
     Private Sub pdRelatorios_PrintPage(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs)
         CanetaDaImpressora = New Pen(Color.Black, 1)
@@ -384,6 +387,9 @@ Public Class Imprimir
         ImprimirProdutos(e)
         e.Graphics.DrawLine(CanetaMarcatexto, 5, Linha, Bobina, Linha)
         ImprimirPagamento(e)
+        For Each Objeto As IDisposable In {FonteNegrito, FonteTitulo, FonteSubtitulo, FonteRodape, FonteNormal, FonteSublinhada, CanetaDaImpressora, CanetaMarcatexto}
+            Objeto.Dispose()
+        Next
         e.HasMorePages = False
     End Sub
 End Class
