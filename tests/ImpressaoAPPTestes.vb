@@ -10,9 +10,13 @@ Public Class ImpressaoAPPTestes
     Public Sub JanelaListaOsPedidosSalvosHojeComTotaisELimparEsvazia()
         Exemplo("1001.xml", 1101, PastaDoMes())
         Exemplo("2001.json", 2101, PastaDoMes())
+        ' A file that holds no order is passed over, with no message.
+        File.WriteAllText(Path.Combine(PastaDoMes(), "1102.xml"), "<order>")
+        Dim mensagens = Caixas(10)
         Dim janela As New Form_ServicoAppOnline
         NaJanela(janela, Sub()
             Bombear(Function() janela.ObjectListPedido.Items.Count >= 2)
+            Assert.Equal(0, mensagens.Result)
             Dim ids = janela.ObjectListPedido.Items.Cast(Of ListViewItem).Select(Function(l) l.SubItems(1).Text).ToList()
             Assert.Equal({"2101", "1101"}, ids.Where(Function(i) i = "2101" OrElse i = "1101"))
             Dim linha = janela.ObjectListPedido.Items.Cast(Of ListViewItem).First(Function(l) l.SubItems(1).Text = "2101")
@@ -47,18 +51,54 @@ Public Class ImpressaoAPPTestes
             Assert.Contains("R$ 62,50", recibo)
         Next
         Bombear(Function() File.Exists(Path.Combine(PastaDoMes(), "1201.xml")))
+
+        ' With no phone the client is left out: one message, and the receipt still prints.
+        Exemplo("1001.xml", 1202, Path.Combine(Servidor, "plataforma"), "client_phone")
+        antes = Pdfs()
+        Dim mensagens = Caixas(20)
+        aceitar = Quando("Form_GenericPedidoIntegracao", Sub(f) CType(f, Form_GenericPedidoIntegracao).btnAceitar.PerformClick())
+
+        Call New Integracao().services()
+
+        Assert.True(aceitar.Wait(5000))
+        Assert.All(Impressos(antes, 2), Sub(recibo) Assert.Contains("PEDIDO: 1202", recibo))
+        Assert.Equal(1, mensagens.Result)
     End Sub
 
     <Fact>
-    Public Sub PedidoRecusadoNaoEImpresso()
+    Public Sub PedidoRecusadoOuFechadoNaoEImpresso()
         Exemplo("1001.xml", 1301, Path.Combine(Servidor, "plataforma"))
         Dim antes = Pdfs()
-        Dim recusar = Quando("Form_GenericPedidoIntegracao", Sub(f) CType(f, Form_GenericPedidoIntegracao).btnCancelar.PerformClick())
-        Dim confirmar = Responder(DialogResult.Yes)
+        ' The question stays open past the 20 seconds of the countdown.
+        Dim pedido As Form = Nothing
+        Dim recusar = Quando("Form_GenericPedidoIntegracao", Sub(f)
+                                                                  pedido = f
+                                                                  CType(f, Form_GenericPedidoIntegracao).btnCancelar.PerformClick()
+                                                              End Sub)
+        Dim aberto = False
+        Dim confirmar = Task.Run(Sub()
+                                     Threading.Thread.Sleep(23000)
+                                     aberto = pedido.Visible
+                                     Responder(DialogResult.Yes).Wait()
+                                 End Sub)
 
         Call New Integracao().services()
 
         Assert.True(recusar.Wait(5000) AndAlso confirmar.Wait(5000))
+        Assert.True(aberto)
+
+        ' Closed with the title bar's button instead: the bell stops too.
+        Exemplo("1001.xml", 1302, Path.Combine(Servidor, "plataforma"))
+        Dim fechar = Quando("Form_GenericPedidoIntegracao", Sub(f)
+                                                                pedido = f
+                                                                f.Close()
+                                                            End Sub)
+
+        Call New Integracao().services()
+
+        Assert.True(fechar.Wait(5000))
+        Dim sino = CType(GetType(Form_GenericPedidoIntegracao).GetField("thread", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(pedido), Threading.Thread)
+        Assert.True(sino.Join(5000))
         Threading.Thread.Sleep(5000)
         Assert.Empty(Pdfs().Except(antes))
     End Sub

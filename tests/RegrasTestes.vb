@@ -47,6 +47,13 @@ Public Class RegrasTestes
             Assert.Equal(0, padrao.IdRestaurante)
             Assert.False(padrao.ImprimirPedidoPendente)
 
+            ' An older file without Ativo is read as not active.
+            File.WriteAllText("c:/DorleRel/apponline.config", Text.RegularExpressions.Regex.Replace(File.ReadAllText("c:/DorleRel/apponline.config"), "<add key=""Ativo""[^>]*>", ""))
+            Dim mensagens = Caixas(5)
+            Dim antigo = New AppOnlineBLL().GetConfigApp()
+            Assert.Equal(0, mensagens.Result)
+            Assert.False(antigo.Ativo)
+
             Using tela As New Form_config
                 tela.Show()
                 Assert.Contains("PDF", tela.ComboImpressoras.Items.Cast(Of String))
@@ -87,6 +94,24 @@ Public Class RegrasTestes
 
         File.WriteAllText(Path.Combine(plataforma, "7103.xml"), "<order><id>7103</id><type>pickup</type></order>")
         Assert.Null(New DorleRel(Token).GetPedidoDorleRel())
+    End Sub
+
+    <Fact>
+    Public Sub TextoQuebradoAvancaUmaLinhaInteiraPorParteDeLinha()
+        Dim fonte As New Font("Arial", 10)
+        Dim texto = "Rua das Flores, 123 - Centro, apartamento 45"
+        ' The box is 1 / 1.3 of the text's width, so the text takes a second line in part.
+        Dim largura = CInt(TextRenderer.MeasureText(texto, fonte).Width / 1.3)
+        Using imagem As New Bitmap(600, 200), grafico = Graphics.FromImage(imagem)
+            Dim pagina As New Printing.PrintPageEventArgs(grafico, New Rectangle(0, 0, 600, 200), New Rectangle(0, 0, 600, 200), Nothing)
+            Dim linhaImpressaoAPP As Single = 0
+            Call New BaseImpressao With {.Bobina = largura}.AddRectLinhaInteira(pagina, texto, fonte, 0, linhaImpressaoAPP, StringAlignment.Near)
+            Dim linhaTalriTia As Single = 0
+            Call New TalriTia.BaseImpressao With {.Bobina = largura}.AddRectLinhaInteira(pagina, texto, fonte, 0, linhaTalriTia, StringAlignment.Near)
+
+            Assert.Equal(CSng(fonte.Height * 2 + 5), linhaImpressaoAPP)
+            Assert.Equal(CSng(fonte.Height * 2 + 5), linhaTalriTia)
+        End Using
     End Sub
 
 End Class

@@ -37,7 +37,7 @@ Public Class AppOnlineConfig
 
         Try
             If GetType(T).IsEnum OrElse (GetType(T).IsGenericType AndAlso GetType(T).GetGenericArguments()(0).IsEnum) Then
-                Return DirectCast([Enum].Parse(GetType(T), stringValue), T)
+                Return DirectCast([Enum].Parse(If(Nullable.GetUnderlyingType(GetType(T)), GetType(T)), stringValue), T)
             Else
                 Return DirectCast(Convert.ChangeType(stringValue, GetType(T), CultureInfo.InvariantCulture), T)
             End If
@@ -97,7 +97,7 @@ Public Class AppOnlineConfig
             config.Save(ConfigurationSaveMode.Modified)
         End If
 
-        If Not config.AppSettings.Settings.AllKeys.Contains("impressora2") Then
+        If Not config.AppSettings.Settings.AllKeys.Contains("impressora2", StringComparer.OrdinalIgnoreCase) Then
             config.AppSettings.Settings.Add("impressora2", "")
             config.Save(ConfigurationSaveMode.Modified)
         End If
@@ -118,7 +118,7 @@ Public Class AppOnlineConfig
         End If
 
         If Not config.AppSettings.Settings.AllKeys.Contains("Ativo") Then
-            config.AppSettings.Settings.Add("Ativo", "")
+            config.AppSettings.Settings.Add("Ativo", "false")
             config.Save(ConfigurationSaveMode.Modified)
         End If
         Return config

@@ -23,6 +23,15 @@ Public Class BaseImpressao
 
     Public Erro As String
 
+    ''' <summary>
+    ''' Releases the fonts and pens that a page created; the next page creates its own.
+    ''' </summary>
+    Public Sub LiberarFontesECanetas()
+        For Each Objeto As IDisposable In {FonteNegrito, FonteTitulo, FonteSubtitulo, FonteRodape, FonteNormal, FonteSublinhada, CanetaDaImpressora, CanetaMarcatexto}
+            Objeto.Dispose()
+        Next
+    End Sub
+
     Public Function ImpressorasInstaladas() As List(Of String)
         Dim Impressoras As PrinterSettings.StringCollection = PrinterSettings.InstalledPrinters
         Dim ListaImpressora As List(Of String) = New List(Of String)
@@ -55,10 +64,9 @@ Public Class BaseImpressao
         Dim SizeRect As New SizeF(Bobina - x, fonte.Height)
 
         ' Calcula quantas linhas serão necessárias para imprimir o texto inteiro, considerando as quebras automáticas.
-        Dim qtdLinhas = CInt(textSize.Width / SizeRect.Width)
-        ' CInt rounds to nearest, so 1.4 widths counts as one line and wrapped text can run past
-        ' the advance. Example: 450 px of text in 270 px gives 1.67, so 2 lines; the box is 3 font
-        ' heights tall and linha moves 2 heights plus 5.
+        Dim qtdLinhas = CInt(Math.Ceiling(textSize.Width / SizeRect.Width))
+        ' Rounded up, so any part of a line counts as a whole line. Example: 350 px of text in 270 px
+        ' gives 1.3, so 2 lines; the box is 3 font heights tall and linha moves 2 heights plus 5.
         If qtdLinhas < 1 Then qtdLinhas = 1 ' Garante que haja pelo menos uma linha.
 
         ' Define a área retangular em que o texto será impresso.
@@ -67,14 +75,15 @@ Public Class BaseImpressao
         ' Define o alinhamento do texto dentro do retângulo.
         Dim stfImp As StringFormat = New StringFormat()
         stfImp.Alignment = alinhamento
-        ' Vertical alignment reuses the horizontal value, so Center also centres the text in the
-        ' box's spare height.
-        stfImp.LineAlignment = alinhamento
+        ' The text keeps to the top of the box, whose spare font height is not part of the advance
+        ' below.
+        stfImp.LineAlignment = StringAlignment.Near
         ' The box wraps the text without clipping it: libgdiplus clips print text by a misplaced box.
         stfImp.FormatFlags = StringFormatFlags.NoClip
 
         ' Desenha o texto dentro do retângulo.
         e.Graphics.DrawString(Texto, fonte, Brushes.Black, Rect, stfImp)
+        stfImp.Dispose()
 
         ' Ajusta a posição vertical da próxima linha após a impressão do texto.
         linha += (fonte.Height * qtdLinhas) + 5
@@ -112,6 +121,7 @@ Public Class BaseImpressao
         stfImp.LineAlignment = alinhamento
         stfImp.FormatFlags = StringFormatFlags.NoClip
         e.Graphics.DrawString(Texto, fonte, Brushes.Black, Rect, stfImp)
+        stfImp.Dispose()
         ' Advances by the measured height only, with no 5-unit gap, unlike the blank case.
         linha += Rect.Height
     End Sub
@@ -162,9 +172,8 @@ Public Class BaseImpressao
     End Sub
 
     ''' <summary>
-    ''' Quantities print through Convert.ToInt32, which rounds half to even: 0.5 prints as 0 and 2.5
-    ''' as 2. The size is hidden when it is Nothing or starts with "-"; an empty size still prints
-    ''' as empty brackets.
+    ''' Quantities print with up to three decimals, so 0.5 prints as 0,5 and 2 as 2. The size is
+    ''' hidden when it is Nothing or starts with "-"; an empty size still prints as empty brackets.
     ''' </summary>
     Private Sub ImprimirItem(item As GenericItem, e As PrintPageEventArgs)
         ' Ajusta a linha antes de imprimir o item
@@ -174,7 +183,7 @@ Public Class BaseImpressao
         Dim LinhaItem As New System.Text.StringBuilder()
 
         ' Adiciona a quantidade e descrição do item à linha
-        LinhaItem.Append(String.Format("{0} ● {1}", Convert.ToInt32(item.item_pedido_qtd), item.item_pedido_descricao))
+        LinhaItem.Append(String.Format("{0:0.###} ● {1}", item.item_pedido_qtd, item.item_pedido_descricao))
 
         ' Adiciona o tamanho do produto à linha, se disponível e se não estiver vazio
         If Not IsNothing(item.Tamanho) AndAlso Left(item.Tamanho, 1) <> "-" Then
@@ -188,7 +197,7 @@ Public Class BaseImpressao
         item.impresso = True
 
         ' Desenha os valores unitário e total do item na impressora
-        DrawText(e, String.Format("{0} x {1} = {2}", Convert.ToInt32(item.item_pedido_qtd),
+        DrawText(e, String.Format("{0:0.###} x {1} = {2}", item.item_pedido_qtd,
                                     FormatNumber(item.item_pedido_valor_unitario, 2),
                                     FormatNumber(item.total, 2)), FonteRodape, 15, Linha, StringAlignment.Near)
 

@@ -134,7 +134,7 @@ Public Class Converter
                 getSaboresPizza(descricao, TipoPizza, itemSoltanex.total, pizzaParts)
             End If
 
-            If (descricao.Trim.StartsWith("*Borda*:")) Or (descricao.StartsWith("*Adicional*:")) Then
+            If (descricao.Trim.StartsWith("*Borda*:")) Or (descricao.Trim.StartsWith("*Adicional*:")) Then
                 getAdicionaisPizza(descricao, pizzaParts)
             End If
 

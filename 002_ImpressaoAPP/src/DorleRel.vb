@@ -11,6 +11,9 @@ Imports System.Xml.Serialization
 Public Class DorleRel
 #Region "API"
     Private ListaPedidoAPP As List(Of order)
+    ' One serializer for orders without table_number: each one built with overrides is a new
+    ' assembly that is never unloaded.
+    Private Shared SerializerSemMesa As XmlSerializer
     ReadOnly Token As String
     ReadOnly Log As New Lazy(Of Log)
     Sub New(Token_Cliente As String)
@@ -119,7 +122,7 @@ Public Class DorleRel
         ' gives "3_"). An order saved in an earlier month is therefore not found.
         Dim Path As String = "C:\DorleRel\Pedidos\" & Now.Month & "_" & Now.Year & "/" & ID.ToString & ".xml"
         If File.Exists(Path) Then
-            Dim Pedido_String = New StreamReader(Path).ReadToEnd()
+            Dim Pedido_String = File.ReadAllText(Path)
             If String.IsNullOrWhiteSpace(Pedido_String) = False Then
                 Try
                     Dim CurrentItem = GetPedido(Pedido_String)
@@ -149,7 +152,8 @@ Public Class DorleRel
                 }
                 Dim attrOverrides As New XmlAttributeOverrides()
                 attrOverrides.Add(GetType(order), "table_number", NewAttr)
-                Serializer = New XmlSerializer(GetType(order), attrOverrides)
+                SerializerSemMesa = If(SerializerSemMesa, New XmlSerializer(GetType(order), attrOverrides))
+                Serializer = SerializerSemMesa
             End If
             Dim CurrentItem As order = Serializer.Deserialize(New StringReader(Xml))
             Return CurrentItem

@@ -24,8 +24,8 @@ Public Class Form_GenericPedidoIntegracao
             thread = New Thread(AddressOf playSound) With {
                 .IsBackground = True
             }
-            ' A background thread cannot keep the process alive if the form is closed without
-            ' aborting it.
+            ' A background thread cannot keep the process alive, and FormClosed aborts it however
+            ' the form is closed.
             thread.Start()
 
             GetInformacoesGerais()
@@ -47,12 +47,18 @@ Public Class Form_GenericPedidoIntegracao
     End Sub
 
     Private Sub playSound()
-        ' Rings every five seconds until one of the close paths aborts this thread.
+        ' Rings every five seconds until the form closes and aborts this thread.
         While True
             Dim sp As Media.SoundPlayer = New Media.SoundPlayer(My.Resources.Bell)
             sp.Play()
             Threading.Thread.Sleep(5000)
+            sp.Stream.Dispose()
+            sp.Dispose()
         End While
+    End Sub
+
+    Private Sub Form_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        thread.Abort()
     End Sub
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
@@ -86,8 +92,10 @@ Public Class Form_GenericPedidoIntegracao
     End Sub
 
     Private Sub btnCancelar_Click(sender As Object, e As EventArgs) Handles btnCancelar.Click
+        ' The countdown waits while the question is open, so it cannot accept the order meanwhile.
+        Timer1.Stop()
         Dim teste As MsgBoxResult = MsgBox(String.Format("Deseja recusar esse pedido ? {0} ATENÇÃO: necessário entrar em contato com o cliente informando cancelamento", vbNewLine), MsgBoxStyle.YesNo, "ATENÇÃO")
-        If teste = MsgBoxResult.No Then Exit Sub
+        If teste = MsgBoxResult.No Then Timer1.Start() : Exit Sub
 
         ' Abort tells the caller the order was declined; OK means accepted, by button or by
         ' timeout.

@@ -83,13 +83,13 @@ Public Class Form_ServicoAppOnline
 
         While True
             Try
-                ' The loop ends on cancellation or after five caught failures. ErroServico is set
-                ' to 0 only on load, so a start through btnIniciar after five failures returns
-                ' here at once.
+                ' The loop ends on cancellation or after five caught failures in a row. Each poll
+                ' that completes sets ErroServico back to 0.
                 If BackgroundWorker.CancellationPending Or ErroServico >= 5 Then Return
                 ' The poll runs on the window's thread, so the order dialog it opens gets its Await
                 ' continuations on its own thread.
                 Invoke(New MethodInvoker(AddressOf integracao.services))
+                ErroServico = 0
                 ' Five seconds between polls. Cancellation is only checked at the top of the loop,
                 ' so a stop can wait for the current poll plus this pause.
                 Thread.Sleep(5000)
@@ -192,7 +192,7 @@ Public Class Form_ServicoAppOnline
                                 If Not GlobalConfig.ListaPedido.Any(Function(c) c.ID = pedido.id) Then
                                     GlobalConfig.ListaPedido.Add(New PedidoDaLista With {
                                                                   .ID = pedido.id,
-                                                                  .Data = Now,
+                                                                  .Data = file.LastWriteTime,
                                                                   .SubTotal = pedido.v_pedido,
                                                                   .Taxa = pedido.v_frete,
                                                                   .Tipo = If(String.IsNullOrWhiteSpace(pedido.endereco_rua), 0, 1),
@@ -205,7 +205,7 @@ Public Class Form_ServicoAppOnline
                             Dim tipo As Int16
                             ' Unknown order types count as delivery (1). Unknown payments below
                             ' count as cash (0).
-                            Select Case pedido.type
+                            Select Case pedido?.type
                                 Case "pickup" : tipo = 0
                                 Case "delivery" : tipo = 1
                                 Case "table_reservation" : tipo = 0
@@ -215,7 +215,7 @@ Public Class Form_ServicoAppOnline
                             End Select
 
                             Dim Moeda As Int16
-                            Select Case pedido.payment
+                            Select Case pedido?.payment
                                 Case "CASH" : Moeda = 0
                                 Case "CARD" : Moeda = 1
                                 Case Else : Moeda = 0

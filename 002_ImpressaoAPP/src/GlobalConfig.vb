@@ -25,7 +25,7 @@ Public Module GlobalConfig
                 End If
                 ' A blank token returns Nothing without caching, so later reads check again, but
                 ' the cached configuration is not reloaded.
-                If String.IsNullOrWhiteSpace(AppOnline.Token) Then
+                If String.IsNullOrWhiteSpace(AppOnline?.Token) Then
                     Return Nothing
                 Else
                     _obdeVia = New DorleRel(_appOnline.Token)

@@ -143,7 +143,7 @@ Public Class Imprimir
             e.Graphics.DrawString(tipo, FonteNormal, Brushes.Black, (FonteNormal.Size * 16) + 4, Linha, New StringFormat)
             Linha += FonteNegrito.Height + 5
             e.Graphics.DrawString("NOME: ", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
-            e.Graphics.DrawString(Cliente.client_first_name & If(IsNothing(Cliente.client_last_name), "", " " & Cliente.client_last_name), FonteNormal, Brushes.Black, (FonteNormal.Size * 5) + 5, Linha, New StringFormat)
+            e.Graphics.DrawString(Cliente?.client_first_name & If(IsNothing(Cliente?.client_last_name), "", " " & Cliente.client_last_name), FonteNormal, Brushes.Black, (FonteNormal.Size * 5) + 5, Linha, New StringFormat)
             Linha += FonteNegrito.Height + 5
             ' The address is printed only for delivery, and only when it has more than two
             ' characters. With no Cliente, endereco stays empty and the line is skipped.
@@ -160,11 +160,11 @@ Public Class Imprimir
             End If
 
             e.Graphics.DrawString("TELEFONE: ", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
-            e.Graphics.DrawString(Cliente.client_phone, FonteNormal, Brushes.Black, (FonteNormal.Size * 9) + 1, Linha, New StringFormat)
+            e.Graphics.DrawString(Cliente?.client_phone, FonteNormal, Brushes.Black, (FonteNormal.Size * 9) + 1, Linha, New StringFormat)
             Linha += FonteTitulo.Height + 5
 
             e.Graphics.DrawString("EMAIL: ", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
-            e.Graphics.DrawString(Cliente.client_email, FonteNormal, Brushes.Black, (FonteNormal.Size * 9) + 1, Linha, New StringFormat)
+            e.Graphics.DrawString(Cliente?.client_email, FonteNormal, Brushes.Black, (FonteNormal.Size * 9) + 1, Linha, New StringFormat)
             Linha += 20
         Catch ex As Exception
             Log.Value.ExibeErro(System.Reflection.MethodBase.GetCurrentMethod().Name, ex, True)
@@ -352,7 +352,7 @@ Public Class Imprimir
     ''' This must run after ImprimirProdutos, because it uses TotalDesconto from that pass.
     ''' </summary>
     Private Sub ImprimirPagamento(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        Dim obs_final As String = Pagamento.payment & " " & Pagamento.instructions
+        Dim obs_final As String = Pagamento?.payment & " " & Pagamento?.instructions
         Dim limiteTexto As New SizeF(Bobina - 40, FonteNormal.Height)
         Dim marginLeft As Short = (FonteNormal.Size * 16) + 4
         Try
@@ -410,9 +410,10 @@ Public Class Imprimir
                 End If
 
             Else
+                ' With no payment data the order's own total is printed.
                 Linha += 5
                 e.Graphics.DrawString("TOTAL PEDIDO:", FonteTitulo, Brushes.Black, 5, Linha, New StringFormat)
-                e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteTitulo, Brushes.Black, marginLeft, Linha, New StringFormat)
+                e.Graphics.DrawString(FormatCurrency(Pedido.total_price), FonteTitulo, Brushes.Black, marginLeft, Linha, New StringFormat)
                 Linha += FonteTitulo.Height + 2
                 e.Graphics.DrawLine(CanetaDaImpressora, 5, Linha, Bobina, Linha)
             End If
@@ -420,50 +421,52 @@ Public Class Imprimir
 
             Linha += 10
             ' Unknown payment codes print as "DINHEIRO". Every label shows the full total_price.
-            Select Case Pagamento.payment
-                Case "CASH"
-                    e.Graphics.DrawString("DINHEIRO:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
-                    e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, marginLeft, Linha, New StringFormat)
-                    Linha += 20
-                Case "CARD"
-                    e.Graphics.DrawString("CARTAO:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
-                    e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, marginLeft, Linha, New StringFormat)
-                    Linha += 20
-                Case "Cartão refeição/alimentação"
-                    e.Graphics.DrawString("CARTAO:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
-                    e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, marginLeft, Linha, New StringFormat)
-                    Linha += 20
-                Case "Cartão na entrega"
-                    e.Graphics.DrawString("CARTAO:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
-                    e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, marginLeft, Linha, New StringFormat)
-                    Linha += 20
-                Case "CARD_PHONE"
-                    e.Graphics.DrawString("TICKET:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
-                    e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, marginLeft, Linha, New StringFormat)
-                    Linha += 20
-                Case "Transferencia Bancaria"
-                    e.Graphics.DrawString("PIX:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
-                    e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, marginLeft, Linha, New StringFormat)
-                    Linha += 20
-                Case Else
-                    e.Graphics.DrawString("DINHEIRO:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
-                    e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, marginLeft, Linha, New StringFormat)
-                    Linha += 20
-            End Select
+            If Not IsNothing(Pagamento) Then
+                Select Case Pagamento.payment
+                    Case "CASH"
+                        e.Graphics.DrawString("DINHEIRO:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
+                        e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, marginLeft, Linha, New StringFormat)
+                        Linha += 20
+                    Case "CARD"
+                        e.Graphics.DrawString("CARTAO:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
+                        e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, marginLeft, Linha, New StringFormat)
+                        Linha += 20
+                    Case "Cartão refeição/alimentação"
+                        e.Graphics.DrawString("CARTAO:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
+                        e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, marginLeft, Linha, New StringFormat)
+                        Linha += 20
+                    Case "Cartão na entrega"
+                        e.Graphics.DrawString("CARTAO:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
+                        e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, marginLeft, Linha, New StringFormat)
+                        Linha += 20
+                    Case "CARD_PHONE"
+                        e.Graphics.DrawString("TICKET:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
+                        e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, marginLeft, Linha, New StringFormat)
+                        Linha += 20
+                    Case "Transferencia Bancaria"
+                        e.Graphics.DrawString("PIX:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
+                        e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, marginLeft, Linha, New StringFormat)
+                        Linha += 20
+                    Case Else
+                        e.Graphics.DrawString("DINHEIRO:", FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
+                        e.Graphics.DrawString(FormatCurrency(Pagamento.total_price), FonteSubtitulo, Brushes.Black, marginLeft, Linha, New StringFormat)
+                        Linha += 20
+                End Select
+            End If
             If Not String.IsNullOrWhiteSpace(obs_final) Then
-                ' This strips the payment codes so that only the free text of the payment and the
-                ' instructions remains.
-                obs_final = obs_final.Replace("CASH", "").Replace("CARD", "")
+                ' A payment code is already printed under its label above, so only the instructions
+                ' remain; free payment text is printed with them.
+                If {"CASH", "CARD", "CARD_PHONE"}.Contains(Pagamento.payment) Then obs_final = Pagamento.instructions
                 AddRectLinhaInteira(e, obs_final, FonteNormal, 5, Linha, StringAlignment.Near, False)
             End If
 
 
             Linha += 20
-            Dim ObservacaoPedido As String = "[DorleRel] : " & Pagamento.id & vbCrLf & Pagamento.instructions
+            Dim ObservacaoPedido As String = "[DorleRel] : " & Pedido.id & vbCrLf & Pagamento?.instructions
             Try
                 ' The scheduled date is added only when for_later is true and fulfill_at has text.
                 ' Any conversion error is swallowed, and the footer prints without the date.
-                If Not IsNothing(Pagamento.for_later) AndAlso Not String.IsNullOrWhiteSpace(Pagamento.fulfill_at) AndAlso Pagamento.for_later Then
+                If Not IsNothing(Pagamento?.for_later) AndAlso Not String.IsNullOrWhiteSpace(Pagamento.fulfill_at) AndAlso Pagamento.for_later Then
                     ' SpecifyKind only marks the value as local time. It does not shift the clock
                     ' value.
                     Dim date_ As Date = Date.SpecifyKind(Pagamento.fulfill_at, DateTimeKind.Local)
@@ -498,6 +501,7 @@ Public Class Imprimir
         ImprimirProdutos(e)
         e.Graphics.DrawLine(CanetaMarcatexto, 5, Linha, Bobina, Linha)
         ImprimirPagamento(e)
+        LiberarFontesECanetas()
         ' Always a single page. Long orders fit because Cupom makes the paper taller per list
         ' entry.
         e.HasMorePages = False

@@ -97,6 +97,7 @@ Public Class ImprimirComprovante
         e.Graphics.DrawLine(CanetaDaImpressora, 5, Linha, Bobina, Linha)
         DrawText(e, _comp, FonteNormal, 5, Linha, StringAlignment.Near)
         e.Graphics.DrawLine(CanetaMarcatexto, 5, Linha, Bobina, Linha)
+        LiberarFontesECanetas()
 
         ' The whole receipt is drawn on a single page.
         e.HasMorePages = False

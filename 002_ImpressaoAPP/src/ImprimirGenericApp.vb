@@ -397,6 +397,7 @@ Public Class ImprimirGenericApp
         e.Graphics.DrawLine(CanetaMarcatexto, 5, Linha, Bobina, Linha)
 
         ImprimirPagamento(e)
+        LiberarFontesECanetas()
         ' The receipt is always a single page, which is why Cupom sizes the page height from the
         ' item count.
         e.HasMorePages = False

@@ -54,6 +54,7 @@ Public Class Integracao
                         SoltanexService.SetSoltanexPedido(Pedido.id)
                     End If
                 End If
+                NewPedido.Dispose()
             Next
         End If
     End Sub
@@ -76,6 +77,7 @@ Public Class Integracao
                     'Imprimir Pedido
                     GetPedido(Pedido)
                 End If
+                NewPedido.Dispose()
             Next
         End If
     End Sub

@@ -19,6 +19,7 @@ Public Class Json
 
             Dim leitor = New StreamReader(Dir)
             Dim Jsonstr As String = leitor.ReadToEnd
+            leitor.Close()
             If (Not String.IsNullOrWhiteSpace(Jsonstr)) Then
                 Dim Result = JsonConvert.DeserializeObject(Of GenericPedido)(Jsonstr)
                 If (Not IsNothing(Result)) Then
