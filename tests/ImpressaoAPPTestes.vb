@@ -55,8 +55,8 @@ Public Class ImpressaoAPPTestes
         ' With no phone the client is left out: one message, and the receipt still prints.
         Exemplo("1001.xml", 1202, Path.Combine(Servidor, "plataforma"), "client_phone")
         antes = Pdfs()
-        Dim mensagens = Caixas(20)
         aceitar = Quando("Form_GenericPedidoIntegracao", Sub(f) CType(f, Form_GenericPedidoIntegracao).btnAceitar.PerformClick())
+        Dim mensagens = aceitar.ContinueWith(Function(t) Caixas(20)).Unwrap()
 
         Call New Integracao().services()
 

@@ -37,7 +37,7 @@ Public Class TalriTiaTestes
 
             ' With no phone the client is left out: one message, and the receipt still prints.
             antes = Pdfs()
-            Dim mensagens = Caixas(20)
+            Dim mensagens = Caixas(30)
             Exemplo("1001.xml", 6102, Path.Combine(Servidor, "plataforma"), "client_phone")
             Assert.Contains("PEDIDO: 6102", Impressos(antes, 1).Single())
             Assert.Equal(1, mensagens.Result)
