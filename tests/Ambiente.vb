@@ -99,11 +99,7 @@ Public Module Ambiente
         Return Task.Run(Sub()
                             Dim limite = Now.AddSeconds(60)
                             Do While Now < limite
-                                Dim janela As Form = Nothing
-                                Try
-                                    janela = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = tipo AndAlso f.Visible)
-                                Catch
-                                End Try
+                                Dim janela = Abertas(tipo).FirstOrDefault()
                                 If janela IsNot Nothing Then
                                     Thread.Sleep(300)
                                     janela.BeginInvoke(New MethodInvoker(Sub() acao(janela)))
@@ -112,6 +108,17 @@ Public Module Ambiente
                                 Thread.Sleep(100)
                             Loop
                         End Sub)
+    End Function
+
+    ''' <summary>
+    ''' The visible windows of the given type; none while another thread changes the list.
+    ''' </summary>
+    Private Function Abertas(tipo As String) As Form()
+        Try
+            Return Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = tipo AndAlso f.Visible).ToArray()
+        Catch
+            Return {}
+        End Try
     End Function
 
     Public Function Responder(resposta As DialogResult) As Task
@@ -127,12 +134,7 @@ Public Module Ambiente
                             Dim vistas As New HashSet(Of Form)
                             Dim limite = Now.AddSeconds(segundos)
                             Do While Now < limite
-                                Dim abertas As Form() = {}
-                                Try
-                                    abertas = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible).ToArray()
-                                Catch
-                                End Try
-                                For Each caixa In abertas
+                                For Each caixa In Abertas("MessageBoxForm")
                                     If vistas.Add(caixa) Then
                                         Thread.Sleep(300)
                                         caixa.BeginInvoke(New MethodInvoker(Sub() caixa.DialogResult = DialogResult.OK))
