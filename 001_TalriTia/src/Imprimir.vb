@@ -105,7 +105,6 @@ Public Class Imprimir
         End Try
     End Sub
     Private Sub ImprimirDadosCliente(e As PrintPageEventArgs)
-        Dim SizeTamanhoBobina As New SizeF(Bobina - 40, FonteNormal.Height)
         Dim EnderecoFinal As String = ""
 
         Try
@@ -152,8 +151,7 @@ Public Class Imprimir
         ' Reset on every page, because each copy raises PrintPage again. Without it a second copy
         ' would show doubled discounts.
         TotalDesconto = 0
-        Dim IncrementoLinhaOpcional As Boolean
-        Dim CorrerAbertura, CorrerFim As Integer, objAdicional As adicional
+        Dim objAdicional As adicional
 
         Dim A_Itens(Qtd_Item) As String
         Dim A_Observacao(Qtd_Item) As String
@@ -271,9 +269,8 @@ Public Class Imprimir
     Private Sub ImprimirPagamento(e As PrintPageEventArgs)
 
         Dim Informacao As String = Pagamento?.payment & " " & Pagamento?.instructions
-        Dim SizeTamanhoBobinaMenorMargens As New SizeF(Bobina - 40, FonteNormal.Height)
         ' Price column x scales with font size, for example size 8 gives 8 * 16 + 4 = 132.
-        Dim LarguraDoPreco As Int16 = (FonteNormal.Size * 16) + 4, Cx As Integer, Cy As Integer
+        Dim LarguraDoPreco As Int16 = (FonteNormal.Size * 16) + 4
         Try
             If Not IsNothing(Pagamento) Then
 

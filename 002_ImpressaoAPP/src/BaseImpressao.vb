@@ -254,7 +254,6 @@ Public Class BaseImpressao
     Private Sub ImprimirPizza(item As GenericItem, e As PrintPageEventArgs)
         ' Inicializa variáveis para armazenar informações sobre o tamanho e as observações da pizza
         Dim Tamanho As String
-        Dim Observacao As String
 
         ' Ajusta a linha e define uma margem para os detalhes da pizza
         Linha += 10

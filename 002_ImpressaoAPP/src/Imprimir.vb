@@ -353,10 +353,8 @@ Public Class Imprimir
     ''' </summary>
     Private Sub ImprimirPagamento(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         Dim obs_final As String = Pagamento?.payment & " " & Pagamento?.instructions
-        Dim limiteTexto As New SizeF(Bobina - 40, FonteNormal.Height)
         Dim marginLeft As Short = (FonteNormal.Size * 16) + 4
         Try
-            Dim Total As String
             If Not IsNothing(Pagamento) Then
 
                 ' tax_value is overwritten with the difference between total and subtotal. For

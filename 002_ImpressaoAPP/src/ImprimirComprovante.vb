@@ -1,5 +1,4 @@
 Imports System.Drawing.Printing
-Imports Log
 
 Public Class ImprimirComprovante
     Inherits BaseImpressao

@@ -1,6 +1,5 @@
 Imports System.Drawing
 Imports System.Drawing.Printing
-Imports ImpressaoAPP.ENTITY
 
 ''' <summary>
 ''' Renders an app order as a non-fiscal receipt on one page and sends copies to up to two named

@@ -25,10 +25,6 @@ Public Class SoltanexService
 
     Public Function GetSoltanexPedido(idRestaurante As String, pedidoPendente As Boolean) As List(Of SoltanexPedido)
         Try
-            Dim url = String.Format("?estabelecimento_id={0}", idRestaurante)
-            url = url & String.Format("&status={0}", If(pedidoPendente, 1, 4))
-            url = url & "&tipo=list"
-
             ' The address is base, restaurant id, then status 1 for pending or 4 otherwise, e.g.
             ' ".../pedido/12/1".
             Dim request As System.Net.WebRequest = WebRequest.Create(String.Format("{0}{1}/{2}", UrlBase, idRestaurante, If(pedidoPendente, 1, 4)))
@@ -57,8 +53,6 @@ Public Class SoltanexService
     ''' </summary>
     Public Sub SetSoltanexPedido(idPedido As Object)
         Try
-            Dim url = String.Format("?pedido_id={0}", idPedido)
-            url = url & "&tipo=altera"
             Dim request As System.Net.WebRequest = WebRequest.Create(String.Format("{0}{1}", UrlBase, idPedido))
             request.Method = "PUT"
 
