@@ -3,12 +3,11 @@ Imports System.Drawing.Printing
 Public Class BaseImpressao
 
     Public Function ImpressorasInstaladas() As List(Of String)
-        Dim LAux = PrinterSettings.InstalledPrinters()
+        Dim Impressoras = PrinterSettings.InstalledPrinters()
         ImpressorasInstaladas = New List(Of String)
-        For Each Item In LAux
-            Call ImpressorasInstaladas.Add(Item)
+        For Each Item In Impressoras
+            ImpressorasInstaladas.Add(Item)
         Next
-        ImpressorasInstaladas = ImpressorasInstaladas
     End Function
     Public Sub AddRectLinhaInteira(ByRef e As PrintPageEventArgs, Texto As String, fonte As Font, x As Integer, ByRef linha As Single, alinhamento As StringAlignment, Optional VisualizarDebug As Boolean = False)
         ' Blank or whitespace text draws nothing but still advances the line by one font height

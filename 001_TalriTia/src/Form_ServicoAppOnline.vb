@@ -230,9 +230,9 @@ Public Class Form_ServicoAppOnline
             ' The folder is named month_year, with no zero padding, so month 3 gives "3_" followed
             ' by the year.
             If Directory.Exists("C:\DorleRel\Pedidos\" & DateAndTime.Now.Month & "_" & DateAndTime.Now.Year) Then
-                Dim TotaldeArquivos As DirectoryInfo = New DirectoryInfo("C:\DorleRel\Pedidos\" & DateAndTime.Now.Month & "_" & DateAndTime.Now.Year)
+                Dim Pasta As DirectoryInfo = New DirectoryInfo("C:\DorleRel\Pedidos\" & DateAndTime.Now.Month & "_" & DateAndTime.Now.Year)
 
-                Dim Arquivos As FileInfo() = TotaldeArquivos.GetFiles
+                Dim Arquivos As FileInfo() = Pasta.GetFiles
 
                 For Each Arquivo In Arquivos
                     ' Each file name must be a numeric order ID plus ".xml". The first name that
@@ -263,7 +263,7 @@ Public Class Form_ServicoAppOnline
         e.Item.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub ObjectListTaxas_ButtonClick(sender As Object, e As CellClickEventArgs) Handles ObjectListPedido.ButtonClick
+    Private Sub ObjectListPedido_ButtonClick(sender As Object, e As CellClickEventArgs) Handles ObjectListPedido.ButtonClick
         ' Reads the ID from column 1 and fetches that order again before printing it.
         Dim PedidoAPI = ObdeVia.GetPedidoJson_Local(CLng(e.Item.SubItems(1).Text))
         If Not IsNothing(PedidoAPI) Then

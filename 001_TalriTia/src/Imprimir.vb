@@ -157,7 +157,7 @@ Public Class Imprimir
         Dim A_Observacao(Qtd_Item) As String
         Dim A_Preco(Qtd_Item) As String
         Dim I_Item As Integer = 0
-        Dim Cx As Integer, Cy As Integer
+        Dim charsFitted As Integer, linesFilled As Integer
         Dim PularLinha As Boolean = False
         Try
             Dim SizeTamanhoBobina As New SizeF(Bobina, FonteNormal.Height)
@@ -199,12 +199,12 @@ Public Class Imprimir
                 PularLinha = False
                 Do While A_Itens(I_Item).Length > 0
 
-                    ' charactersFitted (Cx) gives how much text fits one line of the roll width.
+                    ' charsFitted gives how much text fits one line of the roll width.
                     ' Each pass draws that part and drops it from the string until nothing is
                     ' left.
-                    e.Graphics.MeasureString(A_Itens(I_Item), FonteNormal, SizeTamanhoBobina, StringFormat.GenericDefault, Cx, Cy)
+                    e.Graphics.MeasureString(A_Itens(I_Item), FonteNormal, SizeTamanhoBobina, StringFormat.GenericDefault, charsFitted, linesFilled)
 
-                    e.Graphics.DrawString(A_Itens(I_Item).Substring(0, Cx), FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
+                    e.Graphics.DrawString(A_Itens(I_Item).Substring(0, charsFitted), FonteNegrito, Brushes.Black, 5, Linha, New StringFormat)
 
                     If Mid(A_Itens(I_Item + 1), 7, 1) = "→" Then
                         Linha += FonteNormal.Height : PularLinha = True
@@ -223,7 +223,7 @@ Public Class Imprimir
                         Linha += FonteNormal.Height + 10
                     End If
                     LinhaAtual += 1
-                    A_Itens(I_Item) = A_Itens(I_Item).Substring(Cx)
+                    A_Itens(I_Item) = A_Itens(I_Item).Substring(charsFitted)
                 Loop
 
                 If Not String.IsNullOrWhiteSpace(A_Preco(I_Item)) Then
@@ -247,10 +247,10 @@ Public Class Imprimir
 
                             ' Notes wrap 40 units narrower than items, since they are drawn
                             ' indented at x = 32.
-                            e.Graphics.MeasureString(A_Observacao(I_Item), FonteNormal, SizeTamanhoBobinaMenorMargens, StringFormat.GenericDefault, Cx, Cy)
+                            e.Graphics.MeasureString(A_Observacao(I_Item), FonteNormal, SizeTamanhoBobinaMenorMargens, StringFormat.GenericDefault, charsFitted, linesFilled)
 
-                            e.Graphics.DrawString(A_Observacao(I_Item).Substring(0, Cx), FonteSublinhada, Brushes.Black, 32, Linha, New StringFormat)
-                            A_Observacao(I_Item) = A_Observacao(I_Item).Substring(Cx)
+                            e.Graphics.DrawString(A_Observacao(I_Item).Substring(0, charsFitted), FonteSublinhada, Brushes.Black, 32, Linha, New StringFormat)
+                            A_Observacao(I_Item) = A_Observacao(I_Item).Substring(charsFitted)
                             Linha += FonteNormal.Height
                         Loop
                         If Not PularLinha Then Linha += 10

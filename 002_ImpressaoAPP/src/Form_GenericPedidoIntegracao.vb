@@ -85,7 +85,7 @@ Public Class Form_GenericPedidoIntegracao
         End If
 
     End Sub
-    Private Sub btnOk_Click(sender As Object, e As EventArgs) Handles btnAceitar.Click
+    Private Sub btnAceitar_Click(sender As Object, e As EventArgs) Handles btnAceitar.Click
         DialogResult = Windows.Forms.DialogResult.OK
         thread.Abort()
         Me.Close()
@@ -94,8 +94,8 @@ Public Class Form_GenericPedidoIntegracao
     Private Sub btnCancelar_Click(sender As Object, e As EventArgs) Handles btnCancelar.Click
         ' The countdown waits while the question is open, so it cannot accept the order meanwhile.
         Timer1.Stop()
-        Dim teste As MsgBoxResult = MsgBox(String.Format("Deseja recusar esse pedido ? {0} ATENÇÃO: necessário entrar em contato com o cliente informando cancelamento", vbNewLine), MsgBoxStyle.YesNo, "ATENÇÃO")
-        If teste = MsgBoxResult.No Then Timer1.Start() : Exit Sub
+        Dim resposta As MsgBoxResult = MsgBox(String.Format("Deseja recusar esse pedido ? {0} ATENÇÃO: necessário entrar em contato com o cliente informando cancelamento", vbNewLine), MsgBoxStyle.YesNo, "ATENÇÃO")
+        If resposta = MsgBoxResult.No Then Timer1.Start() : Exit Sub
 
         ' Abort tells the caller the order was declined; OK means accepted, by button or by
         ' timeout.

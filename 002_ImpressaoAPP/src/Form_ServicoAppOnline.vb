@@ -259,7 +259,7 @@ Public Class Form_ServicoAppOnline
         e.Item.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub ObjectListTaxas_ButtonClick(sender As Object, e As CellClickEventArgs) Handles ObjectListPedido.ButtonClick
+    Private Sub ObjectListPedido_ButtonClick(sender As Object, e As CellClickEventArgs) Handles ObjectListPedido.ButtonClick
 
         If GlobalConfig.AppOnline.IdRestaurante > 0 Then
 
@@ -325,7 +325,7 @@ Public Class Form_ServicoAppOnline
     ''' A Windows Forms timer ticks on the UI thread, so LoadFiles can update controls directly. The
     ''' 30000 ms interval reloads every 30 seconds.
     ''' </summary>
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer.Tick
+    Private Sub Timer_Tick(sender As Object, e As EventArgs) Handles Timer.Tick
         LoadFiles()
     End Sub
 

@@ -184,7 +184,7 @@ Public Class Imprimir
         Dim It As New item
         ' Reset on every page so that copies do not add up each other's discounts.
         TotalDesconto = 0
-        Dim mudapagina As Boolean
+        Dim PularLinha As Boolean
         ' VB upper bounds make these arrays one slot longer than the list. The extra empty slot
         ' keeps the i + 1 lookup valid on the last entry.
         Dim PRODUTORESUMIDO(TAMANHO_LISTA) As String
@@ -195,7 +195,7 @@ Public Class Imprimir
         Dim linesFilled As Integer
         Dim temDescricaoProduto As Boolean = False
         Dim item_promo As item = Nothing
-        Dim OBSCOMPLEMENTO As Integer = 1
+        Dim QUANTIDADE As Integer = 1
         Dim itemPromo As String = String.Empty
         Dim item_delivery As item = Nothing
         Dim item_cupom As item = Nothing
@@ -219,16 +219,16 @@ Public Class Imprimir
 
                     ProdutosComprados = New StringBuilder
                     If IsNothing(item_promo) Then
-                        OBSCOMPLEMENTO = It.quantity
+                        QUANTIDADE = It.quantity
                     Else
-                        OBSCOMPLEMENTO = item_promo.quantity
+                        QUANTIDADE = item_promo.quantity
                         item_promo = Nothing
                     End If
 
-                    ProdutosComprados.Append(OBSCOMPLEMENTO & " ● " & It.name)
+                    ProdutosComprados.Append(QUANTIDADE & " ● " & It.name)
                     ' The unit price is derived from the line total. For example, quantity 2 and
                     ' total 30 give "2 x 15.00 = 30.00", formatted in the current culture.
-                    PRODUTOQ_VEZES_VALOR(ContaLista) = OBSCOMPLEMENTO & " x " & FormatNumber((It.total_item_price) / OBSCOMPLEMENTO, 2) & " = " & FormatNumber(It.total_item_price, 2)
+                    PRODUTOQ_VEZES_VALOR(ContaLista) = QUANTIDADE & " x " & FormatNumber((It.total_item_price) / QUANTIDADE, 2) & " = " & FormatNumber(It.total_item_price, 2)
                     PRODUTORESUMIDO(ContaLista) = ProdutosComprados.ToString
 
                     If Not It.instructions.Equals(String.Empty) Or Not itemPromo.Equals(String.Empty) Then
@@ -261,7 +261,7 @@ Public Class Imprimir
             Linha += FonteNormal.Height + 5
 
             While Not i > TAMANHO_LISTA - 1
-                mudapagina = False
+                PularLinha = False
 
 
                 If Not IsNothing(PRODUTORESUMIDO(i)) Then
@@ -275,7 +275,7 @@ Public Class Imprimir
                         ' and 10 points larger when nothing follows.
                         If Mid(PRODUTORESUMIDO(i + 1), 7, 1) = "→" Then
                             Linha += FonteNormal.Height
-                            mudapagina = True
+                            PularLinha = True
                         ElseIf Not String.IsNullOrWhiteSpace(OBSPRODUTO(i)) Then
                             If Not IsNothing(OBSPRODUTO(i)) AndAlso OBSPRODUTO(i).Length > 2 Then
                                 Linha += FonteNormal.Height
@@ -309,7 +309,7 @@ Public Class Imprimir
 
                     Else
 
-                        If mudapagina Then
+                        If PularLinha Then
                             Linha += FonteRodape.Height
 
                         Else
@@ -331,7 +331,7 @@ Public Class Imprimir
                             OBSPRODUTO(i) = OBSPRODUTO(i).Substring(charsFitted)
                             Linha += FonteNormal.Height
                         End While
-                        If Not mudapagina Then
+                        If Not PularLinha Then
                             Linha += 10
                         End If
 

@@ -45,8 +45,8 @@ Public Class Integracao
                 If NewPedido.ShowDialog = Windows.Forms.DialogResult.OK Then
                     ' The order is saved before printing, so a print failure still leaves a local
                     ' copy.
-                    Dim json2 As New Json
-                    json2.SalvarJsonPedido(Pedido)
+                    Dim JsonPedido As New Json
+                    JsonPedido.SalvarJsonPedido(Pedido)
                     'Imprimir Pedido
                     If ImprimirGeneric(Pedido) Then
                         ' The order is marked on the service only after a successful print, so a

@@ -34,9 +34,7 @@ Public Class SoltanexService
                     Return Nothing
                 Else
                     Dim sr As New StreamReader(response.GetResponseStream)
-                    Dim Resonse = Trim(sr.ReadToEnd)
-                    Dim listaPedido = Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of SoltanexPedido))(Resonse)
-                    Return listaPedido
+                    Return Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of SoltanexPedido))(Trim(sr.ReadToEnd))
                 End If
             End Using
         Catch ex As Exception
@@ -61,7 +59,7 @@ Public Class SoltanexService
                     Return
                 Else
                     Dim sr As New StreamReader(response.GetResponseStream)
-                    Dim Resonse = sr.ReadToEnd
+                    sr.ReadToEnd()
                 End If
             End Using
         Catch ex As Exception
