@@ -87,7 +87,7 @@ Public Class AppOnlineConfig
         End If
 
         Dim map = New ExeConfigurationFileMap()
-        map.ExeConfigFilename = Path.Combine(fileName)
+        map.ExeConfigFilename = fileName
 
         Dim config = ConfigurationManager.OpenMappedExeConfiguration(map, ConfigurationUserLevel.None)
         ' These blocks add keys that older files may lack. Each addition is saved at once and only

@@ -72,7 +72,7 @@ Public Class DorleRel
                 ' is parsed as a single order.
                 If Pedido_String.Contains("<root>") Then
                     Document = XElement.Load(New StringReader(Pedido_String))
-                    For Each element In Document.Elements("order").Select(Function(x) x)
+                    For Each element In Document.Elements("order")
                         CurrentItem = GetOrderAPP(element.ToString)
                         ' In the multi-order branch, an order that fails to parse is skipped and
                         ' its XML is not saved.
@@ -108,7 +108,7 @@ Public Class DorleRel
         Try
             Dim CurrentItem = GetPedido(StringPedido)
             Dim Document = XElement.Load(New StringReader(StringPedido))
-            For Each element In Document.Elements("item").Select(Function(i) i)
+            For Each element In Document.Elements("item")
                 CurrentItem.item.Add(GetItem(element.ToString))
             Next
             Return CurrentItem
@@ -127,7 +127,7 @@ Public Class DorleRel
                 Try
                     Dim CurrentItem = GetPedido(Pedido_String)
                     Dim Document = XElement.Load(New StringReader(Pedido_String))
-                    For Each element In Document.Elements("item").Select(Function(i) i)
+                    For Each element In Document.Elements("item")
                         CurrentItem.item.Add(GetItem(element.ToString))
                     Next
                     Return CurrentItem
@@ -155,8 +155,7 @@ Public Class DorleRel
                 SerializerSemMesa = If(SerializerSemMesa, New XmlSerializer(GetType(order), attrOverrides))
                 Serializer = SerializerSemMesa
             End If
-            Dim CurrentItem As order = Serializer.Deserialize(New StringReader(Xml))
-            Return CurrentItem
+            Return Serializer.Deserialize(New StringReader(Xml))
         Catch ex As Exception
             Return Nothing
         End Try
@@ -186,7 +185,7 @@ Public Class DorleRel
                 .item_discount = Document.Element("item_discount").Value.Replace(".", ",")
             End With
             ListaItem.options = New List(Of adicional)
-            For Each [option] In Document.Elements("option").Select(Function(i) i)
+            For Each [option] In Document.Elements("option")
                 ListaItem.options.Add(GetAdicional([option].ToString))
             Next
             Return ListaItem

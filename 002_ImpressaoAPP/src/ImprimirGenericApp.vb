@@ -41,8 +41,7 @@ Public Class ImprimirGenericApp
                 Exit Sub
             End If
 
-            impr = New  _
-           PrintDocument
+            impr = New PrintDocument
 
             ' This reads the system default printer. If there is none, the method stops here even
             ' when the named printers are installed.
@@ -374,8 +373,7 @@ Public Class ImprimirGenericApp
     ''' Runs once per Print() call. Helper errors are logged, then rethrown, so they escape Print()
     ''' and end the copy loop in Cupom.
     ''' </summary>
-    Private Sub pdRelatorios_PrintPage(ByVal sender As Object, ByVal e As  _
-    System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub pdRelatorios_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
 
         CanetaDaImpressora = New Pen(Color.Black, 1)
         CanetaMarcatexto = New Pen(Color.Black, 1)

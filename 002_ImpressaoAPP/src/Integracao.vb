@@ -10,7 +10,7 @@ Public Class Integracao
     ReadOnly Log As New Lazy(Of Log)
     Public Sub New()
         ' TipoApp 1 selects soltanex, and any other value selects club.
-        SoltanexService = New SoltanexService(If(AppOnline.TipoApp = 1, SoltanexService.Tipo.soltanex, SoltanexService.Tipo.club))
+        SoltanexService = New SoltanexService(If(AppOnline.TipoApp = SoltanexService.Tipo.soltanex, SoltanexService.Tipo.soltanex, SoltanexService.Tipo.club))
     End Sub
     Public Sub services()
         ' A token equal to the literal "token" counts as unset and skips this source.
