@@ -29,6 +29,6 @@ if ! (exec 3<>/dev/tcp/127.0.0.1/$porta) 2>/dev/null; then
 fi
 export http_proxy=http://127.0.0.1:$porta
 case $programa in
-  ImpressaoAPP) mono "$raiz/002_ImpressaoAPP/src/bin/Debug/net48/ImpressaoAPP.exe" ;;
-  TalriTia) mono "$raiz/001_TalriTia/src/bin/Debug/net48/TalriTia.exe" ;;
+  ImpressaoAPP) mono "$raiz/ImpressaoAPP/src/bin/Debug/net48/ImpressaoAPP.exe" ;;
+  TalriTia) mono "$raiz/TalriTia/src/bin/Debug/net48/TalriTia.exe" ;;
 esac
